@@ -6,7 +6,7 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     Private tmpTreeNode As TreeNode
-    Private mTreeViewToolTip As ToolTip
+    Private mTreeViewToolTip As New ToolTip
 
     Friend WithEvents StatusBar1 As System.Windows.Forms.StatusBar
 

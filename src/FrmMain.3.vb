@@ -177,7 +177,7 @@ Partial Public Class FrmMain
 
 
 
-    Private Sub FrmMain_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FrmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
             Dim sqlstrs As String
             ' Reads the super-administrator row. An empty column 2 means no time restriction.
@@ -306,7 +306,7 @@ Partial Public Class FrmMain
     ''' <summary>
     ''' End stops the process at once, whatever closed the form.
     ''' </summary>
-    Private Sub FrmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub FrmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         End
     End Sub
 

@@ -1,6 +1,20 @@
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
+    Private fullscreen As Boolean
+    Private oldpoint As Point
+    Private oldwidth, oldheight As Integer
+    Private TiShi As Integer
+
+    Private Const SRCCOPY As Integer = &HCC0020
+    Private Declare Function GetDC Lib "user32" (ByVal hwnd As Integer) As Integer
+    Private Declare Function CreateCompatibleDC Lib "gdi32" (ByVal hdc As Integer) As Integer
+    Private Declare Function CreateCompatibleBitmap Lib "gdi32" (ByVal hdc As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer) As Integer
+    Private Declare Function SelectObject Lib "gdi32" (ByVal hdc As Integer, ByVal hObject As Integer) As Integer
+    Private Declare Function BitBlt Lib "gdi32" (ByVal hDestDC As Integer, ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hSrcDC As Integer, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal dwRop As Integer) As Integer
+    Private Declare Function DeleteDC Lib "gdi32" (ByVal hdc As Integer) As Integer
+    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As Integer) As Integer
+
     ''' <summary>
     ''' WithEvents binds any Handles-clause handlers to whatever object the field holds, so
     ''' assigning a new item moves them to it and setting Nothing detaches them.
