@@ -271,7 +271,7 @@ Partial Class FrmMain
         Next
 
         Me.Timer1 = New System.Windows.Forms.Timer()
-        Me.Timer1.Interval = 1000
+        Me.Timer1.Interval = 500
         Me.Timer2 = New System.Windows.Forms.Timer()
         Me.Timer2.Interval = 5000
         Me.Timer2.Enabled = True
