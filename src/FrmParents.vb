@@ -13,8 +13,8 @@ Public Class FrmParents
         For i As Integer = 0 To 6
             ChkDays(i).Checked = (DataR.Item(5 + i).ToString = i.ToString)
         Next
-        DTPStart.Value = CDate(DataR.Item(12).ToString)
-        DTPEnd.Value = CDate(DataR.Item(13).ToString)
+        DTPStart.Value = Today + CDate(DataR.Item(12).ToString).TimeOfDay
+        DTPEnd.Value = Today + CDate(DataR.Item(13).ToString).TimeOfDay
         DataR.Close()
         Conn.Close()
     End Sub
