@@ -64,12 +64,19 @@ Partial Class FrmMain
     Friend WithEvents MenuC注册 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuC电邮 As System.Windows.Forms.MenuItem
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Private components As System.ComponentModel.IContainer
 
     Public Sub New()
         InitializeComponent()
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.Menu打开 = New System.Windows.Forms.MenuItem("打开(&O)...")
         Me.Menu添加 = New System.Windows.Forms.MenuItem("添加(&A)...")
         Me.Menu删除 = New System.Windows.Forms.MenuItem("删除(&D)")
@@ -169,7 +176,7 @@ Partial Class FrmMain
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator()
         Me.MenuPlayDel = New System.Windows.Forms.ToolStripMenuItem("从播放列表删除")
         Me.MenuPlayADel = New System.Windows.Forms.ToolStripMenuItem("清空播放列表")
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.StripMenuAdd, Me.ToolStripMenuItem1, Me.MenuM菜单, Me.MenuM循环, Me.MenuM随机, Me.ToolStripMenuItem2, Me.MenuPlayDel, Me.MenuPlayADel})
         Me.MenuM菜单.Checked = True
 
@@ -210,7 +217,7 @@ Partial Class FrmMain
         Me.StatusBar1.Panels.Add(New System.Windows.Forms.StatusBarPanel() With {.Width = 330})
         Me.StatusBar1.Panels.Add(New System.Windows.Forms.StatusBarPanel() With {.AutoSize = System.Windows.Forms.StatusBarPanelAutoSize.Spring})
 
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.TreeView1 = New System.Windows.Forms.TreeView()
         Me.TreeView1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TreeView1.ImageList = Me.ImageList2
@@ -270,12 +277,12 @@ Partial Class FrmMain
             hidden.Visible = False
         Next
 
-        Me.Timer1 = New System.Windows.Forms.Timer()
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.Timer1.Interval = 500
-        Me.Timer2 = New System.Windows.Forms.Timer()
+        Me.Timer2 = New System.Windows.Forms.Timer(Me.components)
         Me.Timer2.Interval = 5000
         Me.Timer2.Enabled = True
-        Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon()
+        Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.NotifyIcon1.Text = "儿童学习乐园"
         Me.NotifyIcon1.ContextMenu = Me.ContextMenu1
         Me.NotifyIcon1.Visible = True
