@@ -48,7 +48,7 @@ Namespace Global.AxShockwaveFlashObjects
                         TotalFrames = header(pos + 2) Or (CInt(header(pos + 3)) << 8)
                         ReadyState = 4
                     End If
-                Catch ex As IOException
+                Catch ex As Exception
                 End Try
                 Invalidate()
             End Set
