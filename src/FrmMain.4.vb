@@ -152,7 +152,7 @@ Partial Public Class FrmMain
         End If
     End Sub
     Private Sub MenuC后退_Click(sender As Object, e As System.EventArgs) Handles MenuC后退.Click
-        Me.AxShockwaveFlash1.Back()
+        Me.Menu后退.PerformClick()
     End Sub
     '前进
     Private Sub Menu前进_Click(sender As Object, e As System.EventArgs) Handles Menu前进.Click
@@ -163,7 +163,7 @@ Partial Public Class FrmMain
         End If
     End Sub
     Private Sub MenuC前进_Click(sender As Object, e As System.EventArgs) Handles MenuC前进.Click
-        Me.AxShockwaveFlash1.Forward()
+        Me.Menu前进.PerformClick()
     End Sub
 
     Private Sub Menu帮助H_Click(sender As Object, e As System.EventArgs) Handles Menu帮助H.Click

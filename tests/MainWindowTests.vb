@@ -105,6 +105,14 @@ Public Class MainWindowTests
         Assert.Equal(FormBorderStyle.None, f.FormBorderStyle)
         f.MenuC播暂.PerformClick()
         Assert.Equal("暂停(&P)", f.Menu播暂.Text)
+
+        f.AxShockwaveFlash1.Visible = False
+        f.AxShockwaveFlash2.Visible = True
+        f.AxShockwaveFlash2.Movie = Swf("自定义\二.swf", 100)
+        f.MenuC前进.PerformClick()
+        f.MenuC前进.PerformClick()
+        f.MenuC后退.PerformClick()
+        Assert.Equal(1, f.AxShockwaveFlash2.FrameNum)
     End Sub
 
     <Fact>
