@@ -3,11 +3,7 @@ Public Class FrmLogin
     Private passed As Boolean
 
     Private Sub ButOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButOK.Click
-        Dim CMd As New Data.OleDb.OleDbCommand("Select * From TabUser Where (User = ?)", Conn)
-        CMd.Parameters.AddWithValue("User", "超级管理员")
-        If Conn.State = ConnectionState.Closed Then Conn.Open()
-        Dim DataR As Data.OleDb.OleDbDataReader = CMd.ExecuteReader
-        DataR.Read()
+        Dim DataR As Data.OleDb.OleDbDataReader = ReadSuperAdmin()
         passed = (TXTPassword.Text = DataR.Item(2).ToString)
         DataR.Close()
         Conn.Close()

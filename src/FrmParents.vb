@@ -4,11 +4,7 @@ Public Class FrmParents
     ' (column 5 + d holds d when DayOfWeek d is allowed, 7 when not), 12 and 13 the times.
     Private Sub FrmParents_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
         If Not Me.Visible Then Return
-        Dim CMd As New Data.OleDb.OleDbCommand("Select * From TabUser Where (User = ?)", Conn)
-        CMd.Parameters.AddWithValue("User", "超级管理员")
-        If Conn.State = ConnectionState.Closed Then Conn.Open()
-        Dim DataR As Data.OleDb.OleDbDataReader = CMd.ExecuteReader
-        DataR.Read()
+        Dim DataR As Data.OleDb.OleDbDataReader = ReadSuperAdmin()
         TXTPassword.Text = DataR.Item(2).ToString
         For i As Integer = 0 To 6
             ChkDays(i).Checked = (DataR.Item(5 + i).ToString = i.ToString)

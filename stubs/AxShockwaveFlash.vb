@@ -40,12 +40,9 @@ Namespace Global.AxShockwaveFlashObjects
                 Try
                     Dim header As Byte() = ReadHeader(value)
                     If header IsNot Nothing Then
-                        ' A RECT of 5 + 4 * nbits bits comes first, then the 8.8 frame rate and the
-                        ' 16-bit frame count.
-                        Dim pos As Integer = (5 + 4 * (header(0) >> 3) + 7) \ 8
-                        Dim rate As Double = header(pos + 1) + header(pos) / 256
+                        Dim rate As Double = header(1) + header(0) / 256
                         FrameTimer.Interval = CInt(1000 / If(rate > 0, rate, 12))
-                        TotalFrames = header(pos + 2) Or (CInt(header(pos + 3)) << 8)
+                        TotalFrames = header(2) Or (CInt(header(3)) << 8)
                         ReadyState = 4
                     End If
                 Catch ex As Exception
@@ -54,7 +51,8 @@ Namespace Global.AxShockwaveFlashObjects
             End Set
         End Property
 
-        ' Returns the first bytes of the body after the 8-byte header, inflated for CWS.
+        ' Returns the 8.8 frame rate and the 16-bit frame count that follow the movie's RECT (5 + 4 *
+        ' nbits bits) in the body after the 8-byte header, inflated for CWS.
         Private Shared Function ReadHeader(file As String) As Byte()
             If Not System.IO.File.Exists(file) Then Return Nothing
             Using fs As New FileStream(file, FileMode.Open, FileAccess.Read)
@@ -74,8 +72,9 @@ Namespace Global.AxShockwaveFlashObjects
                     got = body.Read(buf, n, buf.Length - n)
                     n += got
                 Loop While got > 0 AndAlso n < buf.Length
-                If n < (5 + 4 * (buf(0) >> 3) + 7) \ 8 + 4 Then Return Nothing
-                Return buf
+                Dim pos As Integer = (5 + 4 * (buf(0) >> 3) + 7) \ 8
+                If n < pos + 4 Then Return Nothing
+                Return New Byte() {buf(pos), buf(pos + 1), buf(pos + 2), buf(pos + 3)}
             End Using
         End Function
 
