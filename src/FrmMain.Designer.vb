@@ -283,6 +283,7 @@ Partial Class FrmMain
         Me.Timer2.Interval = 5000
         Me.Timer2.Enabled = True
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
+        Me.NotifyIcon1.Icon = Me.Icon
         Me.NotifyIcon1.Text = "儿童学习乐园"
         Me.NotifyIcon1.ContextMenu = Me.ContextMenu1
         Me.NotifyIcon1.Visible = True

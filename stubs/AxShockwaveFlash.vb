@@ -1,7 +1,8 @@
 ' Stand-in for the Shockwave Flash ActiveX control (AxShockwaveFlashObjects.AxShockwaveFlash), a
 ' renderer that this machine lacks. It reads the SWF header of the movie it is given (frame rate
-' and frame count), keeps the frame position as Play, Stop, Back, Forward and GotoFrame move it, and
-' paints its background, the movie's file name and "frame N / total". It renders no SWF content.
+' and frame count), plays it from loading on, keeps the frame position as Play, Stop, Back, Forward
+' and GotoFrame move it, and paints its background, the movie's file name and "frame N / total".
+' It renders no SWF content.
 Imports System.IO
 Imports System.IO.Compression
 
@@ -25,7 +26,8 @@ Namespace Global.AxShockwaveFlashObjects
         End Sub
 
         ''' <summary>
-        ''' Loading a movie reads its header; a missing or non-SWF file leaves the player empty.
+        ''' Loading a movie reads its header and starts playing it, as the control does; a missing or
+        ''' non-SWF file leaves the player empty.
         ''' </summary>
         Public Property Movie As String
             Get
@@ -44,6 +46,7 @@ Namespace Global.AxShockwaveFlashObjects
                         FrameTimer.Interval = CInt(1000 / If(rate > 0, rate, 12))
                         TotalFrames = header(2) Or (CInt(header(3)) << 8)
                         ReadyState = 4
+                        FrameTimer.Start()
                     End If
                 Catch ex As Exception
                 End Try

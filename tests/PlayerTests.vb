@@ -30,6 +30,8 @@ Public Class PlayerTests
         Assert.Equal(4, f.AxShockwaveFlash1.ReadyState)
         Assert.True(f.AxShockwaveFlash1.Visible And f.Menu删除.Enabled And f.MenuC删除.Enabled And f.TBut删除.Enabled)
         Assert.StartsWith("正在播放：我的.swf", f.StatusBar1.Panels(1).Text)
+        Pump(300)
+        Assert.True(f.AxShockwaveFlash1.FrameNum > 0)
     End Sub
 
     <Fact>
@@ -132,6 +134,8 @@ Public Class PlayerTests
         CallPrivate(f, "Timer1_Tick", f, EventArgs.Empty)
         Assert.Equal(0, f.ListBox1.SelectedIndex)
         Assert.Equal(paths(0), f.AxShockwaveFlash1.Movie)
+        Pump(300)
+        Assert.True(f.AxShockwaveFlash1.FrameNum > 0)
 
         f.Menu随机.PerformClick()
         f.AxShockwaveFlash1.GotoFrame(80)
