@@ -345,6 +345,7 @@ Partial Public Class FrmMain
             ' The version page is read as GB2312 text.
             Dim mys As StreamReader = New StreamReader(response.GetResponseStream, System.Text.Encoding.GetEncoding("GB2312"))
             str = mys.ReadToEnd()  ' 读取全部数据
+            mys.Close()
         Catch ex As Exception
             ' A failed request does not end the check; this fixed text is compared in place of the
             ' page.

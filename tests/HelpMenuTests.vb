@@ -39,22 +39,25 @@ Public Class HelpMenuTests
         Assert.Contains("2013 Build 04.2813", text)
     End Sub
 
-    ' Serves one answer to one request on loopback, as the proxy for the program's update page.
-    Private Shared Sub Serve(page As String)
+    ' Serves the pages in turn, one to each request, from one listener on loopback, as the proxy
+    ' for the program's update page.
+    Private Shared Sub Serve(ParamArray pages As String())
         Dim listener As New Sockets.TcpListener(IPAddress.Loopback, 0)
         listener.Start()
         WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", CType(listener.LocalEndpoint, IPEndPoint).Port)
         Dim server As New Threading.Thread(
             Sub()
-                Using client As Sockets.TcpClient = listener.AcceptTcpClient(), stream As Sockets.NetworkStream = client.GetStream()
-                    Dim reader As New StreamReader(stream)
-                    Do While reader.ReadLine() <> ""
-                    Loop
-                    Dim body As Byte() = Text.Encoding.ASCII.GetBytes(page)
-                    Dim head As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf)
-                    stream.Write(head, 0, head.Length)
-                    stream.Write(body, 0, body.Length)
-                End Using
+                For Each page As String In pages
+                    Using client As Sockets.TcpClient = listener.AcceptTcpClient(), stream As Sockets.NetworkStream = client.GetStream()
+                        Dim reader As New StreamReader(stream)
+                        Do While reader.ReadLine() <> ""
+                        Loop
+                        Dim body As Byte() = Text.Encoding.ASCII.GetBytes(page)
+                        Dim head As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf)
+                        stream.Write(head, 0, head.Length)
+                        stream.Write(body, 0, body.Length)
+                    End Using
+                Next
                 listener.Stop()
             End Sub)
         server.IsBackground = True
@@ -64,16 +67,14 @@ Public Class HelpMenuTests
     <Fact>
     Public Sub UpdateCheckComparesThePageWithBothVersionFiles()
         Dim f As FrmMain = NewMain()
-        Dim check = Function(page As String) As String
-                        Serve(page)
-                        Return Answering(Sub() f.MenuItem4.PerformClick()).Single()
-                    End Function
+        Dim check = Function() Answering(Sub() f.MenuItem4.PerformClick()).Single()
+        Serve(IO.File.ReadAllText(Root & "\Common\EtxxlyVer.dll") & "-" & IO.File.ReadAllText(Root & "\Common\EtxxlyBVer.dll"), "140101-001", "130428-002", "130428-001")
         Try
-            Assert.Equal("您好，当前程序和资源包均是最新版本。", check(IO.File.ReadAllText(Root & "\Common\EtxxlyVer.dll") & "-" & IO.File.ReadAllText(Root & "\Common\EtxxlyBVer.dll")))
-            Assert.Equal("您好，最新版儿童学习乐园已发布，请访问官网下载后更新。", check("140101-001"))
-            Assert.Equal("您好，最新版儿童学习乐园资源包已发布，请访问官网下载后更新。", check("130428-002"))
+            Assert.Equal("您好，当前程序和资源包均是最新版本。", check())
+            Assert.Equal("您好，最新版儿童学习乐园已发布，请访问官网下载后更新。", check())
+            Assert.Equal("您好，最新版儿童学习乐园资源包已发布，请访问官网下载后更新。", check())
             IO.File.Delete(Root & "\Common\EtxxlyBVer.dll")
-            Assert.Equal("您好，最新版儿童学习乐园、资源包已发布，请访问官网下载后更新。", check("130428-001"))
+            Assert.Equal("您好，最新版儿童学习乐园、资源包已发布，请访问官网下载后更新。", check())
         Finally
             WebRequest.DefaultWebProxy = Nothing
         End Try
