@@ -58,8 +58,10 @@ Partial Public Class FrmMain
         Dim node As TreeNode = Me.TreeView1.GetNodeAt(e.X, e.Y)
         If node Is Nothing Then
             Me.mTreeViewToolTip.SetToolTip(Me.TreeView1, Nothing)
+            tmpTreeNode = Nothing
         ElseIf node.Bounds.Right < e.X OrElse node.Bounds.Left > e.X Then
             Me.mTreeViewToolTip.SetToolTip(Me.TreeView1, Nothing)
+            tmpTreeNode = Nothing
         Else
             If node Is tmpTreeNode Then Return
 
@@ -234,7 +236,7 @@ Partial Public Class FrmMain
         Dim FSout As New FileStream(outName, FileMode.OpenOrCreate, FileAccess.Write)
         FSout.SetLength(0)
         Dim byteIn(4096) As Byte
-        Dim read As Long = 8
+        Dim read As Long = 0
         Dim outLenght As Long = FSin.Length
         Dim curency As Integer
         Dim Des As New DESCryptoServiceProvider()

@@ -223,6 +223,7 @@ Partial Public Class FrmMain
             End If
         Catch
             If Conn.State = ConnectionState.Open Then Conn.Close()
+            FrmLogin.ShowDialog()
         End Try
         TiShi = 1
         TXTFileName.Text = ""
@@ -300,7 +301,7 @@ Partial Public Class FrmMain
         TXTFileName.Text = ""
         TXTFilePath.Text = ""
         PlayList()
-        waveOutSetVolume(-1, &HFFFF)
+        waveOutSetVolume(-1, &HFFFFFFFF)
     End Sub
 
     ''' <summary>
@@ -430,10 +431,10 @@ Partial Public Class FrmMain
 
         Try
             ' Only items from the 自定义 folder can be deleted.
-            If TXTFileName2.Text = "\自定义\" Then
+            If TXTFileName2.Text = "\自定义\" And TXTFilePath.Text.StartsWith(Application.StartupPath + "\儿童学习乐园\自定义\") Then
 
                 If MsgBox("确实要删除 " + TXTFileName.Text + " 文件吗？", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.Question, "确认") = MsgBoxResult.Yes Then
-                    ' If Kill throws, the catch below leaves the fields and list as they were.
+                    ' If Kill throws, the catch below reports it and leaves the fields and list as they were.
                     Kill(TXTFilePath.Text)
                     TXTFileName.Text = ""
                     TXTFilePath.Text = ""
@@ -453,7 +454,7 @@ Partial Public Class FrmMain
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

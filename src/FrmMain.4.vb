@@ -237,7 +237,7 @@ Partial Public Class FrmMain
             ' FromHbitmap makes its own copy, so the GDI handle can then be deleted.
             ihByRaBa = SelectObject(ihCompatibleDC, ihBaRoldBa)
             Me.PictureBox1.Image = Drawing.Image.FromHbitmap(New IntPtr(ihByRaBa))
-            DeleteDC(ihWindowDC)
+            ReleaseDC(0, ihWindowDC)
             DeleteDC(ihCompatibleDC)
             DeleteObject(ihByRaBa)
             Dim dkzy As New SaveFileDialog
@@ -247,7 +247,7 @@ Partial Public Class FrmMain
             dkzy.FileName = Date.Now.ToString("yyyyMMddhhmmss")
             obmp = CType(Me.PictureBox1.Image, System.Drawing.Bitmap)
             If dkzy.ShowDialog = Windows.Forms.DialogResult.OK Then
-                obmp.Save(dkzy.FileName)
+                obmp.Save(dkzy.FileName, {Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Png}(dkzy.FilterIndex - 1))
 
             End If
             ' The image is disposed whether or not the user saved it.
@@ -479,8 +479,8 @@ Partial Public Class FrmMain
                         If Me.AxShockwaveFlash1.ReadyState = 4 Then
                             ' The bar's maximum is 10 frames short of the movie, e.g. 300 frames
                             ' gives a Maximum of 290.
-                            Me.ProgressBar1.Maximum = AxShockwaveFlash1.TotalFrames - 10  '进度条
-                            Me.ProgressBar1.Value = AxShockwaveFlash1.FrameNum    '进度条
+                            Me.ProgressBar1.Maximum = Math.Max(AxShockwaveFlash1.TotalFrames - 10, 0)  '进度条
+                            Me.ProgressBar1.Value = Math.Min(AxShockwaveFlash1.FrameNum, Me.ProgressBar1.Maximum)    '进度条
                             Me.AxShockwaveFlash1.Loop = True
                         End If
                     Else
@@ -490,8 +490,8 @@ Partial Public Class FrmMain
                 Else
                     If Me.TXTFilePath.Text.IndexOf("歌") >= 0 Or Me.TXTFilePath.Text.IndexOf("诗") >= 0 Or Me.TXTFilePath.Text.IndexOf("成语") >= 0 Or Me.TXTFilePath.Text.IndexOf("故事") >= 0 Then
                         If Me.AxShockwaveFlash2.ReadyState = 4 Then
-                            Me.ProgressBar1.Maximum = AxShockwaveFlash2.TotalFrames - 10  '进度条
-                            Me.ProgressBar1.Value = AxShockwaveFlash2.FrameNum    '进度条
+                            Me.ProgressBar1.Maximum = Math.Max(AxShockwaveFlash2.TotalFrames - 10, 0)  '进度条
+                            Me.ProgressBar1.Value = Math.Min(AxShockwaveFlash2.FrameNum, Me.ProgressBar1.Maximum)    '进度条
                             Me.AxShockwaveFlash2.Loop = True
                         End If
                     Else
@@ -502,8 +502,8 @@ Partial Public Class FrmMain
             Else
                 If Me.AxShockwaveFlash1.Visible = True Then
                     If Me.AxShockwaveFlash1.ReadyState = 4 Then
-                        Me.ProgressBar1.Maximum = AxShockwaveFlash1.TotalFrames - 10  '进度条
-                        Me.ProgressBar1.Value = AxShockwaveFlash1.FrameNum    '进度条
+                        Me.ProgressBar1.Maximum = Math.Max(AxShockwaveFlash1.TotalFrames - 10, 0)  '进度条
+                        Me.ProgressBar1.Value = Math.Min(AxShockwaveFlash1.FrameNum, Me.ProgressBar1.Maximum)    '进度条
                     End If
                     ' Playlist mode moves on 24 frames before the end, e.g. a 300-frame movie
                     ' switches when FrameNum reaches 276.
@@ -531,8 +531,8 @@ Partial Public Class FrmMain
                     End If
                 Else
                     If Me.AxShockwaveFlash2.ReadyState = 4 Then
-                        Me.ProgressBar1.Maximum = AxShockwaveFlash2.TotalFrames - 10  '进度条
-                        Me.ProgressBar1.Value = AxShockwaveFlash2.FrameNum    '进度条
+                        Me.ProgressBar1.Maximum = Math.Max(AxShockwaveFlash2.TotalFrames - 10, 0)  '进度条
+                        Me.ProgressBar1.Value = Math.Min(AxShockwaveFlash2.FrameNum, Me.ProgressBar1.Maximum)    '进度条
                     End If
                     If AxShockwaveFlash2.FrameNum >= AxShockwaveFlash2.TotalFrames - 24 Then
                         If Menu随机.Checked = True Then
@@ -655,6 +655,8 @@ Partial Public Class FrmMain
                 Finally
                     If XmlWriter IsNot Nothing Then XmlWriter.Close()
                 End Try
+            Else
+                Me.ButPlayADel.PerformClick()
             End If
             If Me.ListBox2.Items.Count > 0 Then
                 Dim XmlWriter0 As XmlTextWriter

@@ -16,7 +16,7 @@ Partial Public Class FrmMain
         Call waveOutGetVolume(-1, v)
         ' l takes the first four hex digits of the volume and r the last four. For example, v =
         ' &hC000A000 gives l = &hC000 and r = &hA000.
-        l = "&h" & Strings.Left(Hex(v), 4)
+        l = "&h" & Strings.Left(Hex(v).PadLeft(8, "0"c), 4)
         r = "&h" & Strings.Right(Hex(v), 4)
         Getlr = -1
     End Function
@@ -177,8 +177,8 @@ Partial Public Class FrmMain
             l = 65535
             TButVA.ToolTipText = "当前音量100%"
         End If
-        ' Only l is passed as the new volume value.
-        waveOutSetVolume(-1, l)
+        ' l is set on both channels, the low word and the high word.
+        waveOutSetVolume(-1, l Or (l << 16))
     End Sub
 
     Private Sub MenuCVA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuCVA.Click
@@ -207,7 +207,7 @@ Partial Public Class FrmMain
             l = 5535
             TButVB.ToolTipText = "当前音量5%"
         End If
-        waveOutSetVolume(-1, l)
+        waveOutSetVolume(-1, l Or (l << 16))
     End Sub
 
     Private Sub MenuCVB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuCVB.Click

@@ -8,6 +8,7 @@ Partial Public Class FrmMain
 
     Private Const SRCCOPY As Integer = &HCC0020
     Private Declare Function GetDC Lib "user32" (ByVal hwnd As Integer) As Integer
+    Private Declare Function ReleaseDC Lib "user32" (ByVal hwnd As Integer, ByVal hdc As Integer) As Integer
     Private Declare Function CreateCompatibleDC Lib "gdi32" (ByVal hdc As Integer) As Integer
     Private Declare Function CreateCompatibleBitmap Lib "gdi32" (ByVal hdc As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer) As Integer
     Private Declare Function SelectObject Lib "gdi32" (ByVal hdc As Integer, ByVal hObject As Integer) As Integer

@@ -84,5 +84,7 @@ Public Class ParentsTests
         Assert.True(StartAsksForLogin())
         SetRow(8, "00:00", minute)
         Assert.True(StartAsksForLogin())
+        SetRow(11, "", "")
+        Assert.True(StartAsksForLogin())
     End Sub
 End Class

@@ -77,6 +77,13 @@ Public Class PlayerTests
         Assert.False(IO.File.Exists(Root & "\Common\EtxxlyPlay.xml") Or IO.File.Exists(Root & "\Common\EtxxlyPlayB.xml"))
         f.PlayList()
         Assert.Equal(0, f.ListBox2.Items.Count)
+
+        Pick(f, "贝瓦儿歌\小星星.swf")
+        f.ButPlayAdd.PerformClick()
+        f.ListBox1.SelectedIndex = 0
+        f.ButPlayDel.PerformClick()
+        f.PlayList()
+        Assert.Equal(0, f.ListBox1.Items.Count)
     End Sub
 
     <Fact>
@@ -143,6 +150,15 @@ Public Class PlayerTests
         Assert.InRange(f.ListBox1.SelectedIndex, 0, 1)
         Assert.Equal(f.ListBox2.Items(f.ListBox1.SelectedIndex), f.AxShockwaveFlash1.Movie)
         Assert.Equal(0, f.AxShockwaveFlash1.FrameNum)
+
+        f.Menu随机.PerformClick()
+        f.ListBox1.SelectedIndex = 0
+        f.AxShockwaveFlash1.GotoFrame(95)
+        CallPrivate(f, "Timer1_Tick", f, EventArgs.Empty)
+        Assert.Equal(1, f.ListBox1.SelectedIndex)
+        f.AxShockwaveFlash1.Movie = Swf("自定义\短.swf", 5)
+        CallPrivate(f, "Timer1_Tick", f, EventArgs.Empty)
+        Assert.Equal(0, f.ListBox1.SelectedIndex)
     End Sub
 
     <Fact>
@@ -169,6 +185,11 @@ Public Class PlayerTests
         Assert.Equal(3, seen.Count)
         Pump(300)
         Assert.Equal("外面.swf", f.TreeView1.Nodes(0).Nodes(0).Nodes(0).Text)
+        f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0).Nodes(0)
+        Answering(Sub() f.Menu打开.PerformClick(), ChooseFile(f.OpenFileDialog1, source))
+        seen = Answering(Sub() f.Menu删除.PerformClick(), Press(DialogResult.Yes))
+        Assert.Empty(seen)
+        Assert.True(IO.File.Exists(source))
 
         f.TXTFileName.Text = "外面.swf"
         f.TXTFilePath.Text = target
@@ -227,6 +248,26 @@ Public Class PlayerTests
         f.MenuCVA.PerformClick()
         f.Getlr(l, r)
         Assert.Equal(15535, l)
+        Assert.Equal(l, r)
         Assert.Equal("增加音量20%", f.TButVA.ToolTipText)
+
+        waveOutSetVolume(-1, &H8000800)
+        f.Getlr(l, r)
+        Assert.Equal(&H800, l)
+    End Sub
+
+    <Fact>
+    Public Sub LessonsOfAnyLengthAreDecryptedWhole()
+        Dim plain(4095) As Byte
+        Dim key As Byte() = {1, 2, 3, 4, 5, 6, 7, 8}
+        Dim source As String = Path.GetTempFileName(), target As String = Path.GetTempFileName()
+        Using des As New Security.Cryptography.DESCryptoServiceProvider()
+            IO.File.WriteAllBytes(source, des.CreateEncryptor(key, key).TransformFinalBlock(plain, 0, plain.Length))
+        End Using
+        Dim f As FrmMain = NewMain()
+        CallPrivate(f, "DecryptData", source, target, key, key)
+        Assert.Equal(plain, IO.File.ReadAllBytes(target))
+        IO.File.Delete(source)
+        IO.File.Delete(target)
     End Sub
 End Class
