@@ -406,7 +406,7 @@ Partial Public Class FrmMain
             Dim f As New FileInfo(dir1(3))
             If f.Exists Then
                 If MsgBox(dir1(2) + " 文件已存在,是否要替换已有文件?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.Question, "确认") = MsgBoxResult.Yes Then
-                    FileCopy(dir1(1), dir1(3))
+                    If Path.GetFullPath(dir1(1)) <> Path.GetFullPath(dir1(3)) Then FileCopy(dir1(1), dir1(3))
                     TXTFileName.Text = ""
                     TXTFilePath.Text = ""
                     ' The tree is cleared here and rebuilt by OpenBrower on a new thread.
