@@ -31,12 +31,12 @@ Partial Public Class FrmMain
         dir_list = dirPath.GetDirectories
         For idir = 0 To dir_list.Length - 1
             dirs = dir_list(idir)
-            invoke_return = [Invoke](iHandle, New Object() {dirs.Name, CLASSIO.Directory, node})
+            invoke_return = Invoke(iHandle, New Object() {dirs.Name, CLASSIO.Directory, node})
             AddFile(dirs, invoke_return)
         Next idir
         file_list = dirPath.GetFiles("*.swf")
         For ifile = 0 To file_list.Length - 1
-            [Invoke](iHandle, New Object() {file_list(ifile).Name, CLASSIO.File, node})
+            Invoke(iHandle, New Object() {file_list(ifile).Name, CLASSIO.File, node})
         Next ifile
     End Sub
 

@@ -50,7 +50,6 @@ Partial Public Class FrmMain
     End Sub
     '全屏
     Private Sub Menu全屏_Click(sender As Object, e As System.EventArgs) Handles Menu全屏.Click
-        Dim pointNew As Point
         If fullscreen = True Then '恢复显示
             fullscreen = False      '记录目前所处的屏幕状态（全屏、非全屏）
             ' Normal state is set first so the saved location and size are applied to the restored
@@ -180,8 +179,8 @@ Partial Public Class FrmMain
         Me.TopMost = False
         Me.Menu最前.Checked = False
         Me.MenuC最前.Checked = False
-        Dim Fromregf As New Frm注册
-        Fromregf.ShowDialog()
+        Dim regForm As New Frm注册
+        regForm.ShowDialog()
     End Sub
     Private Sub MenuC注册_Click(sender As Object, e As System.EventArgs) Handles MenuC注册.Click
         Me.Menu注册.PerformClick()
@@ -205,7 +204,6 @@ Partial Public Class FrmMain
         Me.TopMost = False
         Me.Menu最前.Checked = False
         Me.MenuC最前.Checked = False
-        Dim FromabtF As New FrmAbout
         FrmAbout.ShowDialog()
     End Sub
     Private Sub MenuC关于_Click(sender As Object, e As System.EventArgs) Handles MenuC关于.Click
@@ -222,7 +220,7 @@ Partial Public Class FrmMain
         ' this window.
         If Me.fullscreen = True Then
             Dim ihWindowDC As Integer
-            Dim ihByRaBa, ihBaRoldBa As Integer
+            Dim ihBitmap, ihOldBitmap As Integer
             Dim ihCompatibleDC As Integer
             ' GetDC(0) is the device context of the whole screen.
             ihWindowDC = GetDC(0)
@@ -230,24 +228,24 @@ Partial Public Class FrmMain
             Dim screenWidth As Integer, screenHeight As Integer
             screenWidth = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
             screenHeight = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height
-            ihByRaBa = CreateCompatibleBitmap(ihWindowDC, screenWidth, screenHeight)
-            ihBaRoldBa = SelectObject(ihCompatibleDC, ihByRaBa)
+            ihBitmap = CreateCompatibleBitmap(ihWindowDC, screenWidth, screenHeight)
+            ihOldBitmap = SelectObject(ihCompatibleDC, ihBitmap)
             BitBlt(ihCompatibleDC, 0, 0, screenWidth, screenHeight, ihWindowDC, 0, 0, SRCCOPY)
             ' The captured bitmap is swapped back out of the memory DC before conversion.
             ' FromHbitmap makes its own copy, so the GDI handle can then be deleted.
-            ihByRaBa = SelectObject(ihCompatibleDC, ihBaRoldBa)
-            Me.PictureBox1.Image = Drawing.Image.FromHbitmap(New IntPtr(ihByRaBa))
+            ihBitmap = SelectObject(ihCompatibleDC, ihOldBitmap)
+            Me.PictureBox1.Image = Drawing.Image.FromHbitmap(New IntPtr(ihBitmap))
             ReleaseDC(0, ihWindowDC)
             DeleteDC(ihCompatibleDC)
-            DeleteObject(ihByRaBa)
-            Dim dkzy As New SaveFileDialog
-            dkzy.Filter = "JPG格式|*.jpg|bmp格式|*.bmp|GIF格式|*.GIF|All files (*.*)|*.*"
+            DeleteObject(ihBitmap)
+            Dim saveDialog As New SaveFileDialog
+            saveDialog.Filter = "JPG格式|*.jpg|bmp格式|*.bmp|GIF格式|*.GIF|All files (*.*)|*.*"
             ' hh is the 12-hour clock, so a capture at 2 a.m. and one at 2 p.m. share those
             ' digits.
-            dkzy.FileName = Date.Now.ToString("yyyyMMddhhmmss")
+            saveDialog.FileName = Date.Now.ToString("yyyyMMddhhmmss")
             obmp = CType(Me.PictureBox1.Image, System.Drawing.Bitmap)
-            If dkzy.ShowDialog = Windows.Forms.DialogResult.OK Then
-                obmp.Save(dkzy.FileName, {Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Png}(dkzy.FilterIndex - 1))
+            If saveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                obmp.Save(saveDialog.FileName, {Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Png}(saveDialog.FilterIndex - 1))
 
             End If
             ' The image is disposed whether or not the user saved it.
@@ -332,12 +330,12 @@ Partial Public Class FrmMain
         Dim request As System.Net.HttpWebRequest = CType(System.Net.WebRequest.Create(uri), System.Net.HttpWebRequest)
         request.Method = "GET"
         '访问请求
-        Dim tmpSRtemp As String
+        Dim localVer As String
         Dim strreader As StreamReader
         Dim LjDir As String
         Dim response As System.Net.HttpWebResponse
         Dim str As String
-        Dim str1, str2 As String
+        Dim pageVer, pageBVer As String
         Dim Ver As Integer
         Try
             response = CType(request.GetResponse(), System.Net.HttpWebResponse)
@@ -351,11 +349,10 @@ Partial Public Class FrmMain
             ' page.
             str = "Copyright (C) ixvino"
         End Try
-        tmpSRtemp = str.ToString
         ' The first 6 characters of the page are matched against the program version file, and the
         ' last 3 against the resource pack file.
-        str1 = Microsoft.VisualBasic.Left(tmpSRtemp, 6)
-        str2 = Microsoft.VisualBasic.Right(tmpSRtemp, 3)
+        pageVer = Microsoft.VisualBasic.Left(str, 6)
+        pageBVer = Microsoft.VisualBasic.Right(str, 3)
         ' Ver is a bit set: 1 means the program differs, 2 means the resource pack differs, 3
         ' means both.
         Ver = 0
@@ -365,18 +362,18 @@ Partial Public Class FrmMain
         ' message for both updates is shown and the check ends.
         Try
             '读取本地版本标志
-            strreader = File.OpenText(LjDir.ToString())
-            tmpSRtemp = strreader.ReadLine
+            strreader = File.OpenText(LjDir)
+            localVer = strreader.ReadLine
             strreader.Close()
-            tmpSRtemp = tmpSRtemp.ToString()   '取出
-            If tmpSRtemp <> str1 Then Ver = Ver + 1
+            localVer = localVer.ToString()   '取出
+            If localVer <> pageVer Then Ver = Ver + 1
             LjDir = System.Windows.Forms.Application.StartupPath & "\Common\EtxxlyBVer.dll"
             '读取本地版本标志
-            strreader = File.OpenText(LjDir.ToString())
-            tmpSRtemp = strreader.ReadLine
+            strreader = File.OpenText(LjDir)
+            localVer = strreader.ReadLine
             strreader.Close()
-            tmpSRtemp = tmpSRtemp.ToString()   '取出
-            If tmpSRtemp <> str2 Then Ver = Ver + 2
+            localVer = localVer.ToString()   '取出
+            If localVer <> pageBVer Then Ver = Ver + 2
         Catch ex As Exception
             MessageBox.Show("您好，最新版儿童学习乐园、资源包已发布，请访问官网下载后更新。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub '跳出
@@ -466,10 +463,6 @@ Partial Public Class FrmMain
         ' Every error in a tick is swallowed, so the timer keeps running and tries again on the
         ' next tick.
         Try
-            Dim CW As System.Random
-            Dim CW_I As Integer
-            Dim CW2 As System.Random
-            Dim CW2_I As Integer
             ' An empty playlist means a single file is playing. Only paths containing one of the
             ' four category words get the progress bar and looping. Any other file turns looping
             ' off and stops this timer.
@@ -509,11 +502,9 @@ Partial Public Class FrmMain
                     ' switches when FrameNum reaches 276.
                     If AxShockwaveFlash1.FrameNum >= AxShockwaveFlash1.TotalFrames - 24 Then
                         If Menu随机.Checked = True Then
-                            CW = New Random
                             ' Next(n) returns 0 to n-1, so the pick is always a valid index, and
                             ' it can be the item that just played.
-                            CW_I = Int(CW.Next(Me.ListBox1.Items.Count))
-                            Me.ListBox1.SelectedIndex = CW_I
+                            Me.ListBox1.SelectedIndex = New Random().Next(Me.ListBox1.Items.Count)
                             Me.ListBox2.SelectedIndex = Me.ListBox1.SelectedIndex
                         Else
                             ' Sequential order wraps from the last item back to index 0.
@@ -536,9 +527,7 @@ Partial Public Class FrmMain
                     End If
                     If AxShockwaveFlash2.FrameNum >= AxShockwaveFlash2.TotalFrames - 24 Then
                         If Menu随机.Checked = True Then
-                            CW2 = New Random
-                            CW2_I = Int(CW2.Next(Me.ListBox1.Items.Count))
-                            Me.ListBox1.SelectedIndex = CW2_I
+                            Me.ListBox1.SelectedIndex = New Random().Next(Me.ListBox1.Items.Count)
                             Me.ListBox2.SelectedIndex = Me.ListBox1.SelectedIndex
                         Else
                             If Me.ListBox1.SelectedIndex < Me.ListBox1.Items.Count - 1 Then
@@ -659,25 +648,25 @@ Partial Public Class FrmMain
                 Me.ButPlayADel.PerformClick()
             End If
             If Me.ListBox2.Items.Count > 0 Then
-                Dim XmlWriter0 As XmlTextWriter
-                XmlWriter0 = New XmlTextWriter(System.Windows.Forms.Application.StartupPath & "\Common\EtxxlyPlayB.xml", Nothing)
+                Dim XmlWriterB As XmlTextWriter
+                XmlWriterB = New XmlTextWriter(System.Windows.Forms.Application.StartupPath & "\Common\EtxxlyPlayB.xml", Nothing)
                 Try
-                    XmlWriter0.WriteStartDocument()
-                    XmlWriter0.Formatting = Formatting.Indented
-                    XmlWriter0.WriteStartElement("content")
-                    XmlWriter0.WriteStartElement("PlayName")
-                    XmlWriter0.WriteAttributeString("Name", "playListName")
-                    Dim i0 As Integer
-                    For i0 = 0 To Me.ListBox1.Items.Count - 1
-                        XmlWriter0.WriteElementString("player", Me.ListBox2.Items(i0).ToString)
+                    XmlWriterB.WriteStartDocument()
+                    XmlWriterB.Formatting = Formatting.Indented
+                    XmlWriterB.WriteStartElement("content")
+                    XmlWriterB.WriteStartElement("PlayName")
+                    XmlWriterB.WriteAttributeString("Name", "playListName")
+                    Dim iB As Integer
+                    For iB = 0 To Me.ListBox1.Items.Count - 1
+                        XmlWriterB.WriteElementString("player", Me.ListBox2.Items(iB).ToString)
                     Next
-                    XmlWriter0.WriteEndElement()
-                    XmlWriter0.WriteEndElement()
-                    XmlWriter0.WriteEndDocument()
-                    XmlWriter0.Close()
+                    XmlWriterB.WriteEndElement()
+                    XmlWriterB.WriteEndElement()
+                    XmlWriterB.WriteEndDocument()
+                    XmlWriterB.Close()
                 Catch ex As Exception
                 Finally
-                    If XmlWriter0 IsNot Nothing Then XmlWriter0.Close()
+                    If XmlWriterB IsNot Nothing Then XmlWriterB.Close()
                 End Try
             End If
         End If

@@ -46,9 +46,9 @@ Partial Public Class FrmMain
         Try
             ' If no node is selected this throws, and the outer Catch turns the click into a
             ' no-op.
-            Dim btto As String = TreeView1.SelectedNode.Text
+            Dim fileName As String = TreeView1.SelectedNode.Text
             ' Custom items and the two built-in help files are never added to the playlist.
-            If TXTFileName2.Text = "\自定义\" Or btto = "下载更多资源.swf" Or btto = "使用说明(必看).swf" Then
+            If TXTFileName2.Text = "\自定义\" Or fileName = "下载更多资源.swf" Or fileName = "使用说明(必看).swf" Then
             Else
                 ' Only .swf lessons under a 贝瓦 path in the song, poem, idiom or story folders are
                 ' accepted.
@@ -61,7 +61,7 @@ Partial Public Class FrmMain
                                 For i = 0 To ListBox1.Items.Count - 1
                                     ' Duplicates are detected by display name only, so a second
                                     ' file with the same name from another folder is not added.
-                                    If ListBox1.Items.Item(i).ToString = btto Then
+                                    If ListBox1.Items.Item(i).ToString = fileName Then
                                         Y = Y + 1
                                         Exit For
                                     End If
@@ -70,11 +70,11 @@ Partial Public Class FrmMain
                                     ' ListBox1 and ListBox2 are parallel lists, so the name at
                                     ' index i belongs to the path at index i. Both must always be
                                     ' added or removed together.
-                                    ListBox1.Items.Add(btto)
+                                    ListBox1.Items.Add(fileName)
                                     ListBox2.Items.Add(TXTFilePath.Text)
                                 End If
                             Else
-                                ListBox1.Items.Add(btto)
+                                ListBox1.Items.Add(fileName)
                                 ListBox2.Items.Add(TXTFilePath.Text)
                             End If
                             If ListBox1.Items.Count > 0 Then
@@ -95,11 +95,9 @@ Partial Public Class FrmMain
                                     writer1.WriteEndElement()
                                     writer1.WriteEndDocument()
                                     writer1.Close()
-                                Catch exception1 As Exception
+                                Catch ex As Exception
                                 Finally
-                                    If (Not (writer1) Is Nothing) Then
-                                        writer1.Close()
-                                    End If
+                                    If writer1 IsNot Nothing Then writer1.Close()
                                 End Try
                             End If
                             If ListBox2.Items.Count > 0 Then
@@ -119,11 +117,9 @@ Partial Public Class FrmMain
                                     writer2.WriteEndElement()
                                     writer2.WriteEndDocument()
                                     writer2.Close()
-                                Catch exception2 As Exception
+                                Catch ex As Exception
                                 Finally
-                                    If (Not (writer2) Is Nothing) Then
-                                        writer2.Close()
-                                    End If
+                                    If writer2 IsNot Nothing Then writer2.Close()
                                 End Try
                             End If
                         End If
@@ -149,7 +145,6 @@ Partial Public Class FrmMain
         Me.TopMost = False
         Menu最前.Checked = False
         MenuC最前.Checked = False
-        Dim parentsForm As New FrmParents
         My.Forms.FrmParents.ShowDialog()
     End Sub
 

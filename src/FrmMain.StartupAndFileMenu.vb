@@ -194,29 +194,27 @@ Partial Public Class FrmMain
                 DataR.Close()
                 Conn.Close()
             Else
-                Dim dcq(2) As DateTime
+                Dim times(2) As DateTime
                 ' All three values are rebuilt from "HH:mm", so seconds are dropped and only the
                 ' time of day is compared.
-                dcq(0) = Format(CDate(Now.TimeOfDay.ToString), "HH:mm")
-                dcq(1) = Format(CDate(DataR.Item(12).ToString), "HH:mm")
-                dcq(2) = Format(CDate(DataR.Item(13).ToString), "HH:mm")
+                times(0) = Format(CDate(Now.TimeOfDay.ToString), "HH:mm")
+                times(1) = Format(CDate(DataR.Item(12).ToString), "HH:mm")
+                times(2) = Format(CDate(DataR.Item(13).ToString), "HH:mm")
                 If DataR.Item(5) = Now.DayOfWeek Or DataR.Item(6) = Now.DayOfWeek Or DataR.Item(7) = Now.DayOfWeek Or DataR.Item(8) = Now.DayOfWeek Or DataR.Item(9) = Now.DayOfWeek Or DataR.Item(10) = Now.DayOfWeek Or DataR.Item(11) = Now.DayOfWeek Then
                     ' The comparisons are strict, so exactly at the start or end time the login is
                     ' still required.
-                    If dcq(0) > dcq(1) And dcq(0) < dcq(2) Then
+                    If times(0) > times(1) And times(0) < times(2) Then
                         DataR.Close()
                         Conn.Close()
                     Else
                         DataR.Close()
                         Conn.Close()
-                        Dim SQLFrm As New FrmLogin
                         FrmLogin.ShowDialog()
                     End If
 
                 Else
                     DataR.Close()
                     Conn.Close()
-                    Dim SQLFrm As New FrmLogin
                     FrmLogin.ShowDialog()
                 End If
 
