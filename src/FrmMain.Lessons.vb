@@ -23,7 +23,7 @@ Partial Public Class FrmMain
     Private Sub AddFile(ByVal dirPath As DirectoryInfo, ByVal node As TreeNode)
         Dim idir As Integer
         Dim ifile As Integer
-        Dim invoke_return As TreeNode
+        Dim dirNode As TreeNode
         Dim dirs As DirectoryInfo
         Dim dir_list As DirectoryInfo()
         Dim file_list As FileInfo()
@@ -31,8 +31,8 @@ Partial Public Class FrmMain
         dir_list = dirPath.GetDirectories
         For idir = 0 To dir_list.Length - 1
             dirs = dir_list(idir)
-            invoke_return = Invoke(iHandle, New Object() {dirs.Name, CLASSIO.Directory, node})
-            AddFile(dirs, invoke_return)
+            dirNode = Invoke(iHandle, New Object() {dirs.Name, CLASSIO.Directory, node})
+            AddFile(dirs, dirNode)
         Next idir
         file_list = dirPath.GetFiles("*.swf")
         For ifile = 0 To file_list.Length - 1
